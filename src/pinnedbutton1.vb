@@ -96,7 +96,7 @@ Public Class pinnedbutton1
     End Sub
 
     Private Sub pinnedbutton1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        If hovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "\progbackground.png"), 0, 0, Me.Width, Me.Height)
+        If hovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/progbackground.png"), 0, 0, Me.Width, Me.Height)
         Dim txt As String
         ' path must name an existing file, since GetVersionInfo throws otherwise.
         Dim FileInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(path)
@@ -110,8 +110,8 @@ Public Class pinnedbutton1
             txt = Replace(info.Name, info.Extension, "")
         End If
         e.Graphics.DrawString(txt, Me.Font, Brushes.Black, 42, 12)
-        If pinhovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "\pin.png"), Me.Width - 27, 0, 27, Me.Height)
-        If unpin Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "\unpin.png"), Me.Width - 27, 0, 27, Me.Height)
+        If pinhovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/pin.png"), Me.Width - 27, 0, 27, Me.Height)
+        If unpin Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/unpin.png"), Me.Width - 27, 0, 27, Me.Height)
 
     End Sub
 End Class

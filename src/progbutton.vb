@@ -26,7 +26,7 @@ Public Class progbutton
     End Sub
 
     Private Sub progbutton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        If hovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "\progbackground.png"), 0, 0, Me.Width, Me.Height)
+        If hovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/progbackground.png"), 0, 0, Me.Width, Me.Height)
         Dim txt As String
         Dim FileInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(path)
         Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Regular Or FontStyle.Regular, Me.Font.Unit)

@@ -24,7 +24,7 @@ Partial Public Class resultpanel
 
     Private Sub resultpanel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         If hovered Then
-            e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "\searchhover.png"), 0, 0, Me.Width, Me.Height)
+            e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/searchhover.png"), 0, 0, Me.Width, Me.Height)
             Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Underline, Me.Font.Unit)
             e.Graphics.DrawString(txt, f, Brushes.Black, 24, 0)
         Else

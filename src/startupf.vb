@@ -2,10 +2,10 @@ Imports System.Runtime.InteropServices
 
 Public NotInheritable Class startupf
     Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" _
-     (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+     (<MarshalAs(UnmanagedType.LPStr)> ByVal lpClassName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpWindowName As String) As Integer
     Private Declare Function FindWindowEx Lib "user32" Alias "FindWindowExA" _
     (ByVal hWnd1 As Integer, ByVal hWnd2 As Integer, _
-    ByVal lpsz1 As String, ByVal lpsz2 As String) As Integer
+    <MarshalAs(UnmanagedType.LPStr)> ByVal lpsz1 As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpsz2 As String) As Integer
     Public WithEvents h As New WindowsHookLib.LLMouseHook
     Dim tWnd As IntPtr = 0
     Dim bWnd As IntPtr = 0

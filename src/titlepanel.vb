@@ -22,7 +22,7 @@ Public Class titlepanel
         Dim tcolor As Color = Color.FromArgb(255, 2, 21, 113)
         ' The image is read from the skin folder on every paint while hovered. Image.FromFile
         ' throws if searchhover.png is missing from Form1.skinpath.
-        If hovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "\searchhover.png"), 0, 0, Me.Width, Me.Height)
+        If hovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/searchhover.png"), 0, 0, Me.Width, Me.Height)
         Dim b As New SolidBrush(tcolor)
         e.Graphics.DrawString(txt, Me.Font, b, 2, 2)
         Dim p As New Pen(lcolor, 1)
