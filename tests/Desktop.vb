@@ -44,9 +44,17 @@ Public Module Desktop
         Ui.WaitFor(Function() Forms.Form1.Visible AndAlso Forms.treeview.Visible AndAlso Forms.searchbox.Visible, "the menu to open")
     End Sub
 
+    ''' <summary>
+    ''' Closes the menu with a click on the start button, then whatever menu window a test left open.
+    ''' </summary>
     Public Sub CloseMenu()
         If Ui.Run(Function() Forms.startupf.visibility) Then ClickStartButton()
         Ui.WaitFor(Function() Not Forms.startupf.visibility, "the menu to close")
+        Ui.Run(Sub()
+                   For Each open As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) Not TypeOf f Is _7SE.startupf).ToArray
+                       open.Close()
+                   Next
+               End Sub)
     End Sub
 
     ''' <summary>
