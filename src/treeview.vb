@@ -163,6 +163,7 @@ Public Class treeview
         Return appn
     End Function
     Sub GetPinnedProgs()
+        PinnedProgs.Clear()
         If My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath & "\pinnedprog.conf") Then
             Dim readstr As String = My.Computer.FileSystem.ReadAllText(My.Application.Info.DirectoryPath & "\pinnedprog.conf")
             ' Split is given a string where a Char is expected, so it splits on the carriage
@@ -343,10 +344,10 @@ Public Class treeview
         Next
         For Each tn As TreeNode In TreeView1.Nodes
 
-            ' Root texts hold full paths up to here; e.g. AllProgPath & "\Accessories" becomes
+            ' Root texts hold full paths up to here; e.g. AllProgPath & "/Accessories" becomes
             ' "Accessories".
             If tn.Text.Contains(AllProgPath) Then
-                tn.Text = Replace(tn.Text, AllProgPath + "\", "")
+                tn.Text = Replace(tn.Text, AllProgPath + "/", "")
             End If
         Next
         FlowLayoutPanel1.SuspendLayout()
