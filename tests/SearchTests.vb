@@ -1,0 +1,87 @@
+Imports System.IO
+
+''' <summary>
+''' Typing in searchbox shows searchform's results: Programs (the Programs folder), Documents (HOME)
+''' and Favorites ("" under Mono, so it stays empty).
+''' </summary>
+Public Class SearchTests
+    Implements IDisposable
+
+    Private ReadOnly documents As New List(Of String)
+
+    Public Sub New()
+        CloseMenu()
+        ResetPrograms()
+        Commands()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseMenu()
+        documents.ForEach(Sub(d) File.Delete(d))
+    End Sub
+
+    Private Sub Document(ByVal name As String)
+        documents.Add(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), name))
+        File.WriteAllText(documents.Last, "")
+    End Sub
+
+    Private Sub Type(ByVal text As String)
+        Ui.Run(Sub()
+                   Raise(Forms.searchbox.TextBox1, "OnClick", EventArgs.Empty)
+                   Forms.searchbox.TextBox1.Text = text
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The result rows as "Title:" and the rows' names, once the Documents section is in.
+    ''' </summary>
+    Private Function Results(ByVal lastSection As String) As String()
+        Ui.WaitFor(Function() Forms.searchform.SearchResultsLayoutpanel.Controls.OfType(Of _7SE.titlepanel).Any(Function(t) t.txt = lastSection), "the results")
+        Threading.Thread.Sleep(500)
+        Return Ui.Run(Function() Forms.searchform.SearchResultsLayoutpanel.Controls.Cast(Of Control).Select(
+            Function(c) If(TypeOf c Is _7SE.titlepanel, CType(c, _7SE.titlepanel).txt & ":", CType(c, _7SE.resultpanel).txt)).ToArray)
+    End Function
+
+    <Fact>
+    Public Sub TypingShowsResultsBySectionAndAClickOpensOneAndClosesTheMenu()
+        For n As Integer = 1 To 5
+            WriteShortcut(Path.Combine(ProgramFolder, "notepad" & n & ".lnk"), WriteProgram("notepad" & n))
+        Next
+        Document("notes.txt")
+        OpenMenu()
+        Type("note")
+        Assert.True(Ui.Run(Function() Forms.searchform.Visible))
+        Dim shown As String() = Results("Documents")
+        Assert.Equal({"Programs:", "Documents:", "notes"}, shown.Where(Function(r) Not r.StartsWith("notepad")))
+        Assert.Equal(5, shown.Count(Function(r) r.StartsWith("notepad")))
+        Assert.Equal("Search the Internet", Ui.Run(Function() Forms.searchform.defaultbtnslayoutpanel.Controls.OfType(Of _7SE.isearchbtn).Single.txt))
+
+        Ui.Run(Sub() Raise(Forms.searchform.SearchResultsLayoutpanel.Controls(1), "OnClick", EventArgs.Empty))
+        Assert.False(Ui.Run(Function() Forms.Form1.Visible Or Forms.treeview.Visible Or Forms.searchbox.Visible Or Forms.searchform.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub EachSectionShowsAtMost5Rows()
+        For n As Integer = 1 To 6
+            Document("report" & n & ".txt")
+        Next
+        OpenMenu()
+        Type("report")
+        Assert.Equal({"Documents:", "report1", "report2", "report3", "report4", "report5"}, Results("Documents").OrderBy(Function(r) r))
+    End Sub
+
+    <Fact>
+    Public Sub TheCancelIconOrAnEmptyFieldClearTheSearch()
+        Document("letter.txt")
+        OpenMenu()
+        For Each cancel As Action In {Sub() Raise(Forms.searchbox.PictureBox1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)),
+                                      Sub() Forms.searchbox.TextBox1.Text = ""}
+            Type("letter")
+            Results("Documents")
+            Ui.Run(cancel)
+            Assert.Equal("Start search", Ui.Run(Function() Forms.searchbox.TextBox1.Text))
+            Assert.False(Ui.Run(Function() Forms.searchform.Visible))
+            Assert.True(Ui.Run(Function() Forms.userpicture.Visible))
+        Next
+    End Sub
+End Class
