@@ -5,4 +5,3 @@ here=$(cd "$(dirname "$0")" && pwd)
 dotnet build "$here/src/7SE.vbproj" -v q -nologo
 source "$here/stubs/session"
 mono "$here/src/bin/Debug/net48/7SE.exe"
-kill $start_button $focus
