@@ -31,7 +31,7 @@ Public Module Desktop
     End Sub
 
     Public Sub ClickStartButton()
-        Click(500, 1005)
+        Click(580, 1005)
     End Sub
 
     ''' <summary>

@@ -51,6 +51,7 @@ Public Class SearchTests
         OpenMenu()
         Type("note")
         Assert.True(Ui.Run(Function() Forms.searchform.Visible))
+        Assert.True(Ui.Run(Function() Forms.searchform.Bottom < Forms.searchbox.Top), "the results cover the search field")
         Dim shown As String() = Results("Documents")
         Assert.Equal({"Programs:", "Documents:", "notes"}, shown.Where(Function(r) Not r.StartsWith("notepad")))
         Assert.Equal(5, shown.Count(Function(r) r.StartsWith("notepad")))
