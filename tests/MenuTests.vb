@@ -89,6 +89,11 @@ Public Class MenuTests
     End Sub
 
     <Fact>
+    Public Sub HelpAndSupportsShortcutBesideTheProgramTargetsHelppane()
+        Assert.Equal("C:\Windows\helppane.exe", New IWshRuntimeLibrary.WshShell().CreateShortcut(Path.Combine(ExeFolder, "help.lnk")).TargetPath)
+    End Sub
+
+    <Fact>
     Public Sub AClickAfterLeavingTheLinksRunsNothing()
         OpenMenu()
         Dim printers As Control = Link("printers")
