@@ -84,6 +84,8 @@ Public Class LeftPanelTests
         ClickTile(second, MouseButtons.Right, 20)
         Assert.Equal({Tile("second").path}, File.ReadAllLines(pinnedConf))
         Dim first As _7SE.pinnedbutton1 = Tile("first")
+        ' The pin strip lies inside the panel that treeview shows.
+        Assert.True(Ui.Run(Function() Forms.treeview.RectangleToScreen(Forms.treeview.ClientRectangle).Contains(first.PointToScreen(New Point(first.Width - 10, 10)))))
         ClickTile(first, MouseButtons.Left, first.Width - 10)
         Assert.Equal({first.path, second.path}, File.ReadAllLines(pinnedConf))
         Assert.Equal({"Internet", "E-mail", "first*", "second*", "div"}, Tiles().Take(5))
