@@ -49,8 +49,11 @@ Public Class Form1
     End Sub
 
     Private Sub RecentItem_Mouseleave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        recent_items.Close()
-        Me.Select()
+        ' Moving on to the next item keeps the menu open.
+        If Not recent_items.Bounds.Contains(Control.MousePosition) Then
+            recent_items.Close()
+            Me.Select()
+        End If
     End Sub
 
     Private Sub LinkBtn_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -66,10 +69,8 @@ Public Class Form1
         Dim linkbtn As New linkbtn
         linkbtn = CType(sender, linkbtn)
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            ' The action comes from the last hovered link stored in userimageicon, not from the
-            ' clicked button's Tag. Leaving the form or the panel resets it to "form", which only
-            ' sets a hand cursor.
-            Select Case userimageicon
+            ' The action comes from the clicked button's Tag, whether or not its hover has shown.
+            Select Case linkbtn.Tag
                 Case "form"
                     Cursor = Cursors.Hand
                 Case "docs"
@@ -390,8 +391,8 @@ Public Class Form1
 
 
     ''' <summary>
-    ''' Hover and leave on both the form and the link panel reset the key, so a click after leaving
-    ''' a link does not open it.
+    ''' Hover and leave on both the form and the link panel reset the key, so userpicture shows the
+    ''' account picture again.
     ''' </summary>
     Private Sub Form1_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.MouseHover, Me.MouseLeave, LinkLayoutPanel.MouseHover, LinkLayoutPanel.MouseLeave
         userimageicon = "form"
@@ -445,6 +446,7 @@ Public Class Form1
             e.Graphics.DrawString("Back", f, Brushes.Black, 30, 5)
             e.Graphics.DrawImage(backarrow, 5, 5)
         End If
+        f.Dispose()
     End Sub
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
@@ -465,7 +467,7 @@ Public Class Form1
     End Sub
 
     Private Sub recent_items_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles recent_items.MouseLeave
-        ContextMenuStrip1.Close()
+        recent_items.Close()
         Me.Select()
     End Sub
 

@@ -17,8 +17,7 @@ Namespace Global.ApplicationRater
 
         ''' <summary>
         ''' Adds one to the player's score and returns it, or returns 0 when the player has no
-        ''' entry. Entries read back from appcount.conf keep a leading line feed, so they are
-        ''' matched trimmed.
+        ''' entry. Entries are matched with white space around them trimmed.
         ''' </summary>
         Public Function IncreaseScore(ByVal player As String) As Integer
             For Each s As HighScore In scores

@@ -32,6 +32,7 @@ Public Class isearchbtn
             e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/searchhover.png"), 0, 0, Me.Width, Me.Height)
             Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Regular Or FontStyle.Regular, Me.Font.Unit)
             e.Graphics.DrawString(txt, f, Brushes.Black, 24, 2)
+            f.Dispose()
         Else
             e.Graphics.DrawString(txt, Me.Font, Brushes.Navy, 24, 2)
         End If

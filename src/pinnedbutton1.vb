@@ -23,8 +23,9 @@ Public Class pinnedbutton1
             ' Pinned tiles move to panel index 2, and unpinned ones go back to index 9.
             treeview.FlowLayoutPanel1.Controls.SetChildIndex(Pinprog, 2)
             pinned = True
-            ' Before:=1 inserts at the front, so the newest pin is listed first.
-            treeview.PinnedProgs.Add(path, , 1)
+            ' Before:=1 inserts at the front, so the newest pin is listed first; an empty
+            ' collection has no index 1 to insert before.
+            If treeview.PinnedProgs.Count = 0 Then treeview.PinnedProgs.Add(path) Else treeview.PinnedProgs.Add(path, , 1)
             ' The file is deleted and then appended line by line, so it ends up holding exactly
             ' the collection, in the same order.
             If My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath & "\pinnedprog.conf") Then My.Computer.FileSystem.DeleteFile(My.Application.Info.DirectoryPath & "\pinnedprog.conf")
@@ -101,7 +102,10 @@ Public Class pinnedbutton1
         ' path must name an existing file, since GetVersionInfo throws otherwise.
         Dim FileInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(path)
         Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Regular Or FontStyle.Regular, Me.Font.Unit)
-        e.Graphics.DrawImage(ico.ToBitmap, 2, 2, 36, 36)
+        f.Dispose()
+        Using iconbitmap As Bitmap = ico.ToBitmap
+            e.Graphics.DrawImage(iconbitmap, 2, 2, 36, 36)
+        End Using
         txt = FileInfo.FileDescription
         If txt = Nothing Then
             Dim info As New System.IO.FileInfo(path)

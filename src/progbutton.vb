@@ -31,12 +31,15 @@ Public Class progbutton
         Dim FileInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(path)
         Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Regular Or FontStyle.Regular, Me.Font.Unit)
         ' ico must be set before the first paint.
-        e.Graphics.DrawImage(ico.ToBitmap, 2, 2, 36, 36)
+        Using iconbitmap As Bitmap = ico.ToBitmap
+            e.Graphics.DrawImage(iconbitmap, 2, 2, 36, 36)
+        End Using
         ' Me.txt is the field. The local txt holds only the file description.
         e.Graphics.DrawString(Me.txt, Me.Font, Brushes.Black, 42, 3)
         txt = FileInfo.FileDescription
         ' A regular-weight copy of the bold control font, drawn at y 18, below the name.
         e.Graphics.DrawString(txt, f, Brushes.Gray, 42, 18)
+        f.Dispose()
     End Sub
 
     Private Sub progbutton_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -27,13 +27,16 @@ Partial Public Class resultpanel
             e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/searchhover.png"), 0, 0, Me.Width, Me.Height)
             Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Underline, Me.Font.Unit)
             e.Graphics.DrawString(txt, f, Brushes.Black, 24, 0)
+            f.Dispose()
         Else
             e.Graphics.DrawString(txt, Me.Font, Brushes.Black, 24, 0)
         End If
         ' A missing icon falls back to the shortcut resource. Assigning it to ico means later
         ' paints skip the lookup.
         If ico Is Nothing Then ico = My.Resources.scut
-        e.Graphics.DrawImage(ico.ToBitmap, 2, 1, 16, 16)
+        Using iconbitmap As Bitmap = ico.ToBitmap
+            e.Graphics.DrawImage(iconbitmap, 2, 1, 16, 16)
+        End Using
 
     End Sub
 

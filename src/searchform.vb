@@ -96,7 +96,6 @@ Public Class searchform
                         SearchResultsLayoutpanel.Controls.Add(items)
                     Catch ex As Exception
                         MsgBox(ex.Message)
-                        i -= 1
                     End Try
                 Next
             ElseIf dcoll.Count > 0 And dcoll.Count < 5 Then
@@ -115,7 +114,7 @@ Public Class searchform
                         AddHandler items.Click, AddressOf ItemClick
                         SearchResultsLayoutpanel.Controls.Add(items)
                     Catch ex As Exception
-                        i -= 1
+                        ' An item whose icon can't be read is left out.
                     End Try
 
                 Next
@@ -149,7 +148,6 @@ Public Class searchform
                         SearchResultsLayoutpanel.Controls.Add(items)
                     Catch ex As Exception
                         MsgBox(ex.Message)
-                        i -= 1
                     End Try
                 Next
             ElseIf fcoll.Count > 0 And fcoll.Count < 5 Then
@@ -168,7 +166,7 @@ Public Class searchform
                         AddHandler items.Click, AddressOf ItemClick
                         SearchResultsLayoutpanel.Controls.Add(items)
                     Catch ex As Exception
-                        i -= 1
+                        ' An item whose icon can't be read is left out.
                     End Try
 
                 Next
@@ -224,7 +222,6 @@ Public Class searchform
                         SearchResultsLayoutpanel.Controls.Add(items)
                     Catch ex As Exception
                         MsgBox(ex.Message)
-                        i -= 1
                     End Try
 
                 Next
@@ -246,7 +243,7 @@ Public Class searchform
 
                         SearchResultsLayoutpanel.Controls.Add(items)
                     Catch ex As Exception
-                        i -= 1
+                        ' An item whose icon can't be read is left out.
                     End Try
                 Next
             End If
@@ -274,6 +271,10 @@ Public Class searchform
         ' Pattern wraps the typed text in wildcards, e.g. "calc" gives "*calc*.*". Called from the
         ' worker thread; results go into coll, and display is marshalled by AddProgsResults.
         For Each st As String In My.Computer.FileSystem.GetFiles(Form1.AllProgPath, FileIO.SearchOption.SearchAllSubDirectories, "*" & TextBox1.Text & "*.*")
+            If BackgroundWorker1.CancellationPending Then
+                e.Cancel = True
+                Exit Sub
+            End If
             Dim fi As New IO.FileInfo(st)
             ' This comparison is case sensitive, unlike the favorites and documents scans, which
             ' lowercase the name first.
@@ -286,12 +287,18 @@ Public Class searchform
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' Non-empty text other than the placeholder starts a new search. Old results and lists are
-        ' cleared first, so no stale matches mix with the new ones.
+        ' cleared first, so no stale matches mix with the new ones; a scan still running keeps
+        ' them until it has ended, and Timer1_Tick clears them then.
         If (TextBox1.Text <> "Start search" And TextBox1.Text <> Nothing) Then
-            coll.Clear()
-            fcoll.Clear()
-            dcoll.Clear()
-            SearchResultsLayoutpanel.Controls.Clear()
+            If Not (BackgroundWorker1.IsBusy Or BackgroundWorker2.IsBusy Or BackgroundWorker3.IsBusy) Then
+                coll.Clear()
+                fcoll.Clear()
+                dcoll.Clear()
+                For Each c As Control In SearchResultsLayoutpanel.Controls.Cast(Of Control).ToArray
+                    c.Dispose()
+                Next
+                SearchResultsLayoutpanel.Controls.Clear()
+            End If
             BackgroundWorker1.CancelAsync()
             BackgroundWorker2.CancelAsync()
             BackgroundWorker3.CancelAsync()
@@ -304,11 +311,18 @@ Public Class searchform
     End Sub
     ''' <summary>
     ''' Stop first so one Start gives exactly one search. The scan then begins one second after
-    ''' typing started, not on every keystroke.
+    ''' typing started, not on every keystroke, or a second later while a cancelled scan ends.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Timer1.Stop()
         BackgroundWorker1.CancelAsync()
+        If BackgroundWorker1.IsBusy Or BackgroundWorker2.IsBusy Or BackgroundWorker3.IsBusy Then
+            Timer1.Start()
+            Exit Sub
+        End If
+        For Each c As Control In SearchResultsLayoutpanel.Controls.Cast(Of Control).ToArray
+            c.Dispose()
+        Next
         SearchResultsLayoutpanel.Controls.Clear()
         coll.Clear()
         fcoll.Clear()
@@ -319,6 +333,10 @@ Public Class searchform
     Private Sub BackgroundWorker2_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
         Dim i As Integer = 0
         For Each st As String In My.Computer.FileSystem.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Favorites), FileIO.SearchOption.SearchAllSubDirectories, "*" & TextBox1.Text & "*.*")
+            If BackgroundWorker2.CancellationPending Then
+                e.Cancel = True
+                Exit Sub
+            End If
             Dim fi As New IO.FileInfo(st)
             If fi.Name.ToLower <> "desktop.ini" Then
                 fcoll.Add(st)
@@ -330,8 +348,9 @@ Public Class searchform
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' Runs on the UI thread once the programs search ends. The searches are chained, programs
         ' then documents then favorites, so only one worker scans at a time and the sections
-        ' appear in that order.
+        ' appear in that order. A scan that failed says why once the next one has started.
         BackgroundWorker3.RunWorkerAsync()
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message)
 
 
     End Sub
@@ -339,6 +358,10 @@ Public Class searchform
     Private Sub BackgroundWorker3_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker3.DoWork
         Dim i As Integer = 0
         For Each st As String In My.Computer.FileSystem.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), FileIO.SearchOption.SearchAllSubDirectories, "*" & TextBox1.Text & "*.*")
+            If BackgroundWorker3.CancellationPending Then
+                e.Cancel = True
+                Exit Sub
+            End If
             Dim fi As New IO.FileInfo(st)
             If fi.Name.ToLower <> "desktop.ini" Then
                 dcoll.Add(st)
@@ -351,6 +374,7 @@ Public Class searchform
         ' Last link of the chain: the favorites search starts only after the documents search has
         ' completed.
         BackgroundWorker2.RunWorkerAsync()
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message)
     End Sub
 
     Private Sub searchform_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged

@@ -64,7 +64,9 @@ Public NotInheritable Class startupf
     End Sub
 
     Private Sub startupf_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        e.Graphics.DrawImage(My.Resources.startupimage, 0, 0, Me.Width, Me.Height)
+        Using startupimage As Bitmap = My.Resources.startupimage
+            e.Graphics.DrawImage(startupimage, 0, 0, Me.Width, Me.Height)
+        End Using
     End Sub
 
 End Class

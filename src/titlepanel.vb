@@ -25,10 +25,12 @@ Public Class titlepanel
         If hovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/searchhover.png"), 0, 0, Me.Width, Me.Height)
         Dim b As New SolidBrush(tcolor)
         e.Graphics.DrawString(txt, Me.Font, b, 2, 2)
+        b.Dispose()
         Dim p As New Pen(lcolor, 1)
         ' lwidth is the end x of the divider line, not its length. The line runs at y = 10, from x
         ' = xloc to x = lwidth.
         e.Graphics.DrawLine(p, xloc, 10, lwidth, 10)
+        p.Dispose()
     End Sub
 
     Private Sub resultpanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

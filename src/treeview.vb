@@ -15,7 +15,7 @@ Public Class treeview
         Dim lnk As New IO.FileInfo(path)
         Dim targ As WshShortcut
         ' The extension test is case-sensitive; any other file, including ".LNK", takes its icon
-        ' from iconSource. Branches with a missing target fall through and return Nothing.
+        ' from iconSource. Branches with a missing target fall through to the shortcut icon.
         If lnk.Extension = ".lnk" Then
             If lnk.Name.ToLower <> "desktop.ini" Then
                 targ = shell.CreateShortcut(path)
@@ -34,7 +34,7 @@ Public Class treeview
                         End If
 
                     Else
-                        If My.Computer.FileSystem.FileExists(f.FullName) Then
+                        If My.Computer.FileSystem.DirectoryExists(f.FullName) Then
                             Dim asc As Icon = My.Resources.folder_icon
                             Return asc
                         Else
@@ -51,9 +51,11 @@ Public Class treeview
             Dim ic As Icon = iconSource.geticon(path)
             Return ic
         End If
+        Return My.Resources.scut
     End Function
     'Check if the target of a shortcut exists
     Private Function IsLNKExist(ByVal path As String) As Boolean
+        If New IO.FileInfo(path).Extension <> ".lnk" Then Return My.Computer.FileSystem.FileExists(path)
         Dim shell As New WshShell
         Dim targ As WshShortcut = shell.CreateShortcut(path)
         If My.Computer.FileSystem.FileExists(targ.TargetPath) Then
@@ -62,8 +64,9 @@ Public Class treeview
             Return False
         End If
     End Function
-    'Get path of the shortcuts LNK path
+    'Get path of the shortcuts LNK path; a file that is no shortcut is its own target
     Private Function GetLNKTargetPath(ByVal path As String) As String
+        If New IO.FileInfo(path).Extension <> ".lnk" Then Return path
         Dim shell As New WshShell
         Dim targ As WshShortcut = shell.CreateShortcut(path)
         If My.Computer.FileSystem.FileExists(targ.TargetPath) Then
@@ -109,7 +112,12 @@ Public Class treeview
                 If oFile.Name <> "desktop.ini" Then
                     oNode = New TreeNode
                     oNode.Text = Replace(oFile.Name, oFile.Extension, "")
-                    ImageList1.Images.Add(GetIconForLNK(oFile.FullName))
+                    Try
+                        ImageList1.Images.Add(GetIconForLNK(oFile.FullName))
+                    Catch ex As Exception
+                        ' A file that can't be read is left out, and the rest of the folder stays.
+                        Continue For
+                    End Try
                     ' Index 0 is the folder icon from the designer; each file appends its own
                     ' icon, so the newest one is at Count - 1.
                     oNode.ImageIndex = ImageList1.Images.Count - 1
@@ -132,6 +140,7 @@ Public Class treeview
         browser_key = Registry.ClassesRoot.OpenSubKey(key_b)
         ' Passing Nothing reads the key's default value.
         DefaultBrowserPath = CStr(browser_key.GetValue(Nothing))
+        browser_key.Close()
         Dim m As Match
         ' The match starts at the first non-quote character and greedily runs to the last ".exe";
         ' e.g. """C:\App\b.exe"" -url ""%1""" gives C:\App\b.exe. The key must exist and contain
@@ -148,6 +157,7 @@ Public Class treeview
         Dim browser_key As RegistryKey
         browser_key = Registry.ClassesRoot.OpenSubKey(key_b)
         DefaultBrowserPath = CStr(browser_key.GetValue(Nothing))
+        browser_key.Close()
         Dim m As Match
         Dim r As Regex = New Regex("[^""].*\.exe", RegexOptions.IgnoreCase)
         m = r.Match(DefaultBrowserPath)
@@ -194,9 +204,9 @@ Public Class treeview
             For Each line As String In split
                 If line.Trim <> Nothing Then
                     ' Each line must be "path;score", as written by RateApp; a line without ";"
-                    ' makes GetValue(1) throw. The path keeps its leading line feed here and is
-                    ' trimmed where it is used.
-                    Dim spl As String() = line.Split(";")
+                    ' makes GetValue(1) throw. Trim takes off the line feed that leads each line
+                    ' after the first.
+                    Dim spl As String() = line.Trim.Split(";")
                     apprater.AddScore(spl.GetValue(0), spl.GetValue(1))
                     hasapps = 1
                 End If
@@ -221,6 +231,9 @@ Public Class treeview
     End Function
     Sub AddRatedApps()
         ' The panel is rebuilt from scratch: browser, mail, pins, divider, then rated apps.
+        For Each c As Control In Me.FlowLayoutPanel1.Controls.Cast(Of Control).ToArray
+            c.Dispose()
+        Next
         Me.FlowLayoutPanel1.Controls.Clear()
         Dim pro As New progbutton
         pro.path = GetDefaultBrowserPath()
@@ -242,7 +255,7 @@ Public Class treeview
                 ' With pins, rated buttons are capped at 7 minus the pin count, e.g. 3 pins leave
                 ' room for 4; without pins there is no cap.
                 If inhovek <= 7 - PinnedProgs.Count Then
-                    If My.Computer.FileSystem.FileExists(a.Player.Trim) Then
+                    If IsLNKExist(a.Player.Trim) Then
                         If CompareRatedAppToPinnedApp(a.Player.Trim) = False Then
                             Dim b As New pinnedbutton1
                             ' Scores are keyed by the shortcut path, while the button launches the
@@ -257,7 +270,7 @@ Public Class treeview
                     Exit For
                 End If
             Else
-                If My.Computer.FileSystem.FileExists(a.Player.Trim) Then
+                If IsLNKExist(a.Player.Trim) Then
                     If CompareRatedAppToPinnedApp(a.Player.Trim) = False Then
                         Dim b As New pinnedbutton1
                         b.path = GetLNKTargetPath(a.Player.Trim)
@@ -324,7 +337,11 @@ Public Class treeview
         For Each filez As String In My.Computer.FileSystem.GetFiles(AllProgPath)
             If Not filez.Contains("desktop.ini") Then
                 Dim etre As TreeNode = New TreeNode
-                ImageList1.Images.Add(GetIconForLNK(filez))
+                Try
+                    ImageList1.Images.Add(GetIconForLNK(filez))
+                Catch ex As Exception
+                    Continue For
+                End Try
                 etre.ImageIndex = ImageList1.Images.Count - 1
                 etre.SelectedImageIndex = ImageList1.Images.Count - 1
                 ' Replace removes every occurrence of the extension text, and the text still holds

@@ -113,6 +113,14 @@ Public Module Desktop
     End Sub
 
     ''' <summary>
+    ''' A file whose content can't be read: a link to a file that is gone.
+    ''' </summary>
+    Public Sub WriteUnreadable(ByVal file As String)
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        Process.Start("ln", $"-s ""{file}.gone"" ""{file}""").WaitForExit()
+    End Sub
+
+    ''' <summary>
     ''' An executable that logs its name, as the command stand-ins do.
     ''' </summary>
     Public Function WriteProgram(ByVal name As String) As String

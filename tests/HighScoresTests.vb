@@ -7,8 +7,7 @@ Imports ApplicationRater
 Public Class HighScoresTests
     <Fact>
     Public Sub ALaunchOfAShortcutReadBackFromAppcountConfCountsOnItsEntry()
-        ' appcount.conf is split on the carriage return, so every entry after the first keeps the
-        ' line feed before it, and its score is read as text.
+        ' An entry is matched with white space around it trimmed, and its score is read as text.
         Dim scores As New HighScores
         scores.AddScore("/p/a.lnk", "2")
         scores.AddScore(vbLf & "/p/b.lnk", "5")

@@ -44,6 +44,13 @@ Public Class LeftPanelTests
         Ui.Run(Sub() Raise(target, "OnMouseClick", New MouseEventArgs(button, 1, x, 10, 0)))
     End Sub
 
+    Private Sub ClickNode(ByVal tree As TreeView, ByVal text As String)
+        Ui.Run(Sub()
+                   Dim node As TreeNode = tree.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = text)
+                   Raise(tree, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, node.Bounds.X + 5, node.Bounds.Y + 5))
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub InternetAndEmailStartTheDefaultBrowserAndMailer()
         OpenMenu()
@@ -126,5 +133,42 @@ Public Class LeftPanelTests
         Assert.Equal({"Internet", "E-mail", "pinned*", "div", "used7", "used6", "used5", "used4", "used3", "alpha"}, Tiles())
         Ui.Run(Sub() Raise(Forms.Form1.allprogbtn, "OnClick", EventArgs.Empty))
         Assert.True(Ui.Run(Function() Forms.treeview.FlowLayoutPanel1.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub ALaunchAfterARestartCountsOnTheStoredLineAndAProgramThatIsNoShortcutCountsToo()
+        Dim first As String = Shortcut("first")
+        Dim second As String = Shortcut("second")
+        Dim tool As String = Path.Combine(ProgramFolder, "tool")
+        File.Copy(WriteProgram("tool"), tool)
+        File.WriteAllText(countConf, first & ";2" & vbCrLf & second & ";1" & vbCrLf)
+        OpenMenu()
+        Ui.Run(Sub() Raise(Forms.Form1.allprogbtn, "OnClick", EventArgs.Empty))
+        Dim tree As TreeView = Ui.Run(Function() Forms.treeview.TreeView1)
+        ClickNode(tree, "second")
+        ClickNode(tree, "tool")
+        Assert.Equal({first & ";2", second & ";2", tool & ";1"}, File.ReadAllLines(countConf))
+        Assert.Equal({"Internet", "E-mail", "div", "first", "second", "tool"}, Tiles())
+        ' A shortcut starts nothing under Mono; the program does.
+        Assert.Equal({"tool"}, WaitForCommands(1))
+    End Sub
+
+    <Fact>
+    Public Sub ShortcutsToAFolderOrToNothingAndAnUnreadableFileLeaveTheRestInPlace()
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "folder")).FullName
+        WriteShortcut(Path.Combine(ProgramFolder, "folder.lnk"), folder)
+        Dim gone As String = Path.Combine(ProgramFolder, "gone.lnk")
+        WriteShortcut(gone, Path.Combine(Path.GetTempPath, "gone"))
+        WriteUnreadable(Path.Combine(ProgramFolder, "Games", "aaa.lnk"))
+        Shortcut("beta", "Games")
+        File.WriteAllText(pinnedConf, WriteProgram("pinned") & vbCrLf)
+        File.WriteAllText(countConf, gone & ";2" & vbCrLf & Shortcut("used") & ";1" & vbCrLf)
+        OpenMenu()
+        Assert.Equal({"Internet", "E-mail", "pinned*", "div", "used"}, Tiles())
+        Dim tree As TreeView = Ui.Run(Function() Forms.treeview.TreeView1)
+        Assert.Equal({"folder", "Games", "gone", "used"}, Ui.Run(Function() tree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t.ToLower).ToArray))
+        Dim games As TreeNode = Ui.Run(Function() tree.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Games"))
+        Ui.Run(Sub() games.Expand())
+        Assert.Equal({"beta"}, Ui.Run(Function() games.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray))
     End Sub
 End Class

@@ -94,16 +94,15 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub AClickAfterLeavingTheLinksRunsNothing()
+    Public Sub AClickRunsTheClickedLinkBeforeItsHoverAndNotTheLastHoveredOne()
         OpenMenu()
         Dim printers As Control = Link("printers")
+        Dim connectTo As Control = Link("connectto")
         Ui.Run(Sub()
                    Raise(printers, "OnMouseHover", EventArgs.Empty)
-                   Raise(Forms.Form1.LinkLayoutPanel, "OnMouseLeave", EventArgs.Empty)
-                   Raise(printers, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                   Raise(connectTo, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
                End Sub)
-        Threading.Thread.Sleep(1000)
-        Assert.Empty(Commands())
+        Assert.Equal({"control netconnections"}, WaitForCommands(1))
     End Sub
 
     <Fact>

@@ -71,6 +71,42 @@ Public Class SearchTests
         Assert.Equal({"Documents:", "report1", "report2", "report3", "report4", "report5"}, Results("Documents").OrderBy(Function(r) r))
     End Sub
 
+    ''' <summary>
+    ''' Closes the message with the pointer on the results, where the focus goes back then.
+    ''' </summary>
+    Private Sub CloseMessage()
+        Ui.WaitFor(Function() Application.OpenForms.OfType(Of Form).Any(Function(f) f.GetType.Name = "MessageBoxForm"), "the message")
+        Xdotool("mousemove 200 700")
+        Ui.Run(Sub() Application.OpenForms.OfType(Of Form).First(Function(f) f.GetType.Name = "MessageBoxForm").Close())
+    End Sub
+
+    <Fact>
+    Public Sub AShortcutThatCantBeReadIsLeftOutAfterOneMessage()
+        For n As Integer = 1 To 4
+            WriteShortcut(Path.Combine(ProgramFolder, "report" & n & ".lnk"), WriteProgram("report" & n))
+        Next
+        WriteUnreadable(Path.Combine(ProgramFolder, "report0.lnk"))
+        OpenMenu()
+        Type("report")
+        CloseMessage()
+        Assert.Equal({"Programs:", "report1", "report2", "report3", "report4"}, Results("Programs").OrderBy(Function(r) r))
+        Assert.False(Ui.Run(Function() Application.OpenForms.OfType(Of Form).Any(Function(f) f.GetType.Name = "MessageBoxForm")))
+    End Sub
+
+    <Fact>
+    Public Sub AScanThatFailsSaysWhy()
+        Dim folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        OpenMenu()
+        ' The Documents folder can't be reached.
+        Directory.Move(folder, folder & ".away")
+        Try
+            Type("letter")
+            CloseMessage()
+        Finally
+            Directory.Move(folder & ".away", folder)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TheCancelIconOrAnEmptyFieldClearTheSearch()
         Document("letter.txt")
