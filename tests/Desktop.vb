@@ -58,6 +58,16 @@ Public Module Desktop
     End Sub
 
     ''' <summary>
+    ''' Waits for the program's message box and closes it with the pointer on the menu, where the
+    ''' focus goes back then.
+    ''' </summary>
+    Public Sub CloseMessage()
+        Ui.WaitFor(Function() Application.OpenForms.OfType(Of Form).Any(Function(f) f.GetType.Name = "MessageBoxForm"), "the message")
+        Xdotool("mousemove 200 700")
+        Ui.Run(Sub() Application.OpenForms.OfType(Of Form).First(Function(f) f.GetType.Name = "MessageBoxForm").Close())
+    End Sub
+
+    ''' <summary>
     ''' The lines the command stand-ins logged since the last call.
     ''' </summary>
     Public Function Commands() As String()

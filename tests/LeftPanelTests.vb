@@ -123,10 +123,7 @@ Public Class LeftPanelTests
         Assert.Equal(Ui.Run(Function() tree.ImageList.Images.Count) - 1, Ui.Run(Function() tree.Nodes(1).Nodes(0).ImageIndex))
 
         For launch As Integer = 1 To 2
-            Ui.Run(Sub()
-                       Dim at As Rectangle = tree.Nodes(0).Bounds
-                       Raise(tree, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(tree.Nodes(0), MouseButtons.Left, 1, at.X + 5, at.Y + 5))
-                   End Sub)
+            ClickNode(tree, "alpha")
             Assert.Contains(alpha & ";" & launch, File.ReadAllLines(countConf).Select(Function(l) l.Trim))
         Next
         ' Each launch rebuilds the panel, still at most 7 less the one pin.

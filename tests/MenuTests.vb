@@ -134,8 +134,7 @@ Public Class MenuTests
         Assert.Equal({"recent-item"}, WaitForCommands(1))
         item.Tag = Path.Combine(Path.GetTempPath, "gone")
         Ui.Post(Sub() recentItemClick.Invoke(Forms.Form1, {item, EventArgs.Empty}))
-        Ui.WaitFor(Function() Application.OpenForms.OfType(Of Form).Any(Function(f) f.GetType.Name = "MessageBoxForm"), "the message")
-        Ui.Run(Sub() Application.OpenForms.OfType(Of Form).First(Function(f) f.GetType.Name = "MessageBoxForm").Close())
+        CloseMessage()
     End Sub
 
     <Fact>

@@ -71,15 +71,6 @@ Public Class SearchTests
         Assert.Equal({"Documents:", "report1", "report2", "report3", "report4", "report5"}, Results("Documents").OrderBy(Function(r) r))
     End Sub
 
-    ''' <summary>
-    ''' Closes the message with the pointer on the results, where the focus goes back then.
-    ''' </summary>
-    Private Sub CloseMessage()
-        Ui.WaitFor(Function() Application.OpenForms.OfType(Of Form).Any(Function(f) f.GetType.Name = "MessageBoxForm"), "the message")
-        Xdotool("mousemove 200 700")
-        Ui.Run(Sub() Application.OpenForms.OfType(Of Form).First(Function(f) f.GetType.Name = "MessageBoxForm").Close())
-    End Sub
-
     <Fact>
     Public Sub AShortcutThatCantBeReadIsLeftOutAfterOneMessage()
         For n As Integer = 1 To 4
