@@ -191,8 +191,10 @@ Public Class Form1
     ''' own forms does not close the menu.
     ''' </summary>
     Private Sub Form1_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
-        ' The child forms are closed before the menu itself.
+        ' The child forms are closed before the menu itself, searchform first, since its closing
+        ' shows userpicture again.
         If Form.ActiveForm Is Nothing Then
+            searchform.Close()
             userpicture.Close()
             treeview.Close()
             searchbox.Close()

@@ -42,12 +42,13 @@ Public NotInheritable Class startupf
                 visibility = True
                 Form1.Activate()
             Else
-                ' Closing the menu closes every menu window, not just Form1.
+                ' Closing the menu closes every menu window, not just Form1. searchform goes first,
+                ' since its closing shows userpicture again.
+                searchform.Close()
                 Form1.Close()
                 userpicture.Close()
                 treeview.Close()
                 searchbox.Close()
-                searchform.Close()
                 visibility = False
             End If
         End If

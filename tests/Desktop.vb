@@ -11,7 +11,18 @@ Public Module Desktop
     Public ReadOnly StubFolder As String = Path.GetFullPath(Path.Combine(ExeFolder, "../../../../stubs"))
 
     Public Function Xdotool(ByVal arguments As String) As String
-        Dim info As New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Return CommandOutput("xdotool", arguments)
+    End Function
+
+    ''' <summary>
+    ''' Whether X shows the window: under Mono a hidden form can keep Visible True.
+    ''' </summary>
+    Public Function OnScreen(ByVal window As IntPtr) As Boolean
+        Return CommandOutput("xwininfo", "-id " & window.ToInt64).Contains("IsViewable")
+    End Function
+
+    Private Function CommandOutput(ByVal program As String, ByVal arguments As String) As String
+        Dim info As New ProcessStartInfo(program, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using p As Process = Process.Start(info)
             Dim output As String = p.StandardOutput.ReadToEnd
             p.WaitForExit()

@@ -62,6 +62,32 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub AfterASearchTheStartButtonClosesEveryMenuWindow()
+        Document("letter.txt")
+        OpenMenu()
+        Type("letter")
+        Results("Documents")
+        ClickStartButton()
+        Ui.WaitFor(Function() Not Forms.startupf.visibility, "the menu to close")
+        Threading.Thread.Sleep(500)
+        Assert.Empty(Ui.Run(Function() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible And Not TypeOf f Is _7SE.startupf).Select(Function(f) f.Name).ToArray))
+    End Sub
+
+    <Fact>
+    Public Sub AfterFocusClosedTheMenuTheNextSearchShowsItsResults()
+        Document("letter.txt")
+        OpenMenu()
+        Type("letter")
+        Results("Documents")
+        Xdotool("windowactivate " & StartButton())
+        Ui.WaitFor(Function() Not Forms.startupf.visibility, "the menu to close")
+        OpenMenu()
+        Type("letter")
+        Assert.Equal({"Documents:", "letter"}, Results("Documents"))
+        Assert.True(OnScreen(Ui.Run(Function() Forms.searchform.Handle)))
+    End Sub
+
+    <Fact>
     Public Sub EachSectionShowsAtMost5Rows()
         For n As Integer = 1 To 6
             Document("report" & n & ".txt")
