@@ -38,8 +38,7 @@ Public Class Form1
     Private Sub RecentItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
 
-            Dim runitem As New ToolStripMenuItem
-            runitem = CType(sender, ToolStripMenuItem)
+            Dim runitem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
             ' Tag holds the full path of the recent file, which opens with its associated program.
             ' Any failure is shown in a message box.
             Process.Start(runitem.Tag)
@@ -57,8 +56,7 @@ Public Class Form1
     End Sub
 
     Private Sub LinkBtn_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim linkbtn As New linkbtn
-        linkbtn = CType(sender, linkbtn)
+        Dim linkbtn As linkbtn = CType(sender, linkbtn)
         ' The hovered link's Tag becomes the key for the next click, and userpicture is repainted
         ' to follow it.
         userimageicon = linkbtn.Tag
@@ -66,8 +64,7 @@ Public Class Form1
     End Sub
 
     Private Sub LinkBtn_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        Dim linkbtn As New linkbtn
-        linkbtn = CType(sender, linkbtn)
+        Dim linkbtn As linkbtn = CType(sender, linkbtn)
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' The action comes from the clicked button's Tag, whether or not its hover has shown.
             Select Case linkbtn.Tag
@@ -133,9 +130,8 @@ Public Class Form1
                 Case "help"
                     Process.Start(My.Application.Info.DirectoryPath & "\help.lnk")
                 Case "run"
-                    Dim a As New Object
                     ' Shell.Application is bound late, and FileRun opens the Windows Run dialog.
-                    a = CreateObject("Shell.Application")
+                    Dim a As Object = CreateObject("Shell.Application")
                     a.FileRun()
             End Select
         End If
@@ -204,8 +200,7 @@ Public Class Form1
     End Sub
 
     Private Sub ShutDownBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim ssh_button As New sh_button
-        ssh_button = CType(sender, sh_button)
+        Dim ssh_button As sh_button = CType(sender, sh_button)
         Select Case ssh_button.Tag
             Case "shutdown"
                 ' /t 00 shuts down with no delay, and /f closes running applications without

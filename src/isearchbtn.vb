@@ -30,7 +30,7 @@ Public Class isearchbtn
             ' searchhover.png is read from the skin folder on each hovered paint and must exist
             ' there.
             e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/searchhover.png"), 0, 0, Me.Width, Me.Height)
-            Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Regular Or FontStyle.Regular, Me.Font.Unit)
+            Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Regular, Me.Font.Unit)
             e.Graphics.DrawString(txt, f, Brushes.Black, 24, 2)
             f.Dispose()
         Else

@@ -18,8 +18,7 @@ Public Class pinnedbutton1
         If e.Button = Windows.Forms.MouseButtons.Left And e.X < (Width - 27) Then
             Process.Start(path)
         ElseIf Not pinned Then
-            Dim Pinprog As New pinnedbutton1
-            Pinprog = DirectCast(sender, pinnedbutton1)
+            Dim Pinprog As pinnedbutton1 = DirectCast(sender, pinnedbutton1)
             ' Pinned tiles move to panel index 2, and unpinned ones go back to index 9.
             treeview.FlowLayoutPanel1.Controls.SetChildIndex(Pinprog, 2)
             pinned = True
@@ -33,12 +32,10 @@ Public Class pinnedbutton1
                 My.Computer.FileSystem.WriteAllText(My.Application.Info.DirectoryPath & "\pinnedprog.conf", p & vbNewLine, True)
             Next
             If treeview.PinnedProgs.Count = 7 Then
-                Dim d As New div
                 treeview.FlowLayoutPanel1.Controls.RemoveAt(9)
             End If
         Else
-            Dim Pinprog As New pinnedbutton1
-            Pinprog = DirectCast(sender, pinnedbutton1)
+            Dim Pinprog As pinnedbutton1 = DirectCast(sender, pinnedbutton1)
             treeview.FlowLayoutPanel1.Controls.SetChildIndex(Pinprog, 9)
             pinned = False
             Dim pn As Integer = 1
@@ -101,8 +98,6 @@ Public Class pinnedbutton1
         Dim txt As String
         ' path must name an existing file, since GetVersionInfo throws otherwise.
         Dim FileInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(path)
-        Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Regular Or FontStyle.Regular, Me.Font.Unit)
-        f.Dispose()
         Using iconbitmap As Bitmap = ico.ToBitmap
             e.Graphics.DrawImage(iconbitmap, 2, 2, 36, 36)
         End Using

@@ -29,7 +29,7 @@ Public Class progbutton
         If hovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/progbackground.png"), 0, 0, Me.Width, Me.Height)
         Dim txt As String
         Dim FileInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(path)
-        Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Regular Or FontStyle.Regular, Me.Font.Unit)
+        Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Regular, Me.Font.Unit)
         ' ico must be set before the first paint.
         Using iconbitmap As Bitmap = ico.ToBitmap
             e.Graphics.DrawImage(iconbitmap, 2, 2, 36, 36)

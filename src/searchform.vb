@@ -71,7 +71,7 @@ Public Class searchform
         Else
             ' The section title is added only when there is at least one match, so empty sections
             ' leave no heading.
-            If dcoll.Count > 0 And dcoll.Count >= 1 Then
+            If dcoll.Count > 0 Then
                 AddDocTitle()
 
             End If
@@ -127,7 +127,7 @@ Public Class searchform
             Dim d As New MethodInvoker(AddressOf AddFavResults)
             Me.Invoke(d)
         Else
-            If fcoll.Count > 0 And fcoll.Count >= 1 Then
+            If fcoll.Count > 0 Then
                 AddFavTitle()
 
             End If
@@ -198,7 +198,7 @@ Public Class searchform
             Dim d As New MethodInvoker(AddressOf AddProgsResults)
             Me.Invoke(d)
         Else
-            If coll.Count > 0 And coll.Count >= 1 Then
+            If coll.Count > 0 Then
                 AddProgTitle()
             End If
             If coll.Count >= 5 Then
@@ -267,7 +267,6 @@ Public Class searchform
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        Dim i As Integer = 0
         ' Pattern wraps the typed text in wildcards, e.g. "calc" gives "*calc*.*". Called from the
         ' worker thread; results go into coll, and display is marshalled by AddProgsResults.
         For Each st As String In My.Computer.FileSystem.GetFiles(Form1.AllProgPath, FileIO.SearchOption.SearchAllSubDirectories, "*" & TextBox1.Text & "*.*")
@@ -331,7 +330,6 @@ Public Class searchform
     End Sub
 
     Private Sub BackgroundWorker2_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
-        Dim i As Integer = 0
         For Each st As String In My.Computer.FileSystem.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Favorites), FileIO.SearchOption.SearchAllSubDirectories, "*" & TextBox1.Text & "*.*")
             If BackgroundWorker2.CancellationPending Then
                 e.Cancel = True
@@ -356,7 +354,6 @@ Public Class searchform
     End Sub
 
     Private Sub BackgroundWorker3_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker3.DoWork
-        Dim i As Integer = 0
         For Each st As String In My.Computer.FileSystem.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), FileIO.SearchOption.SearchAllSubDirectories, "*" & TextBox1.Text & "*.*")
             If BackgroundWorker3.CancellationPending Then
                 e.Cancel = True

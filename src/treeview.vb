@@ -27,29 +27,19 @@ Public Class treeview
                     ' Hidden+System+Directory targets take the folder branch.
                     If f.Attributes <> IO.FileAttributes.Directory And f.Attributes <> IO.FileAttributes.Hidden + IO.FileAttributes.System + IO.FileAttributes.Directory Then
                         If My.Computer.FileSystem.FileExists(f.FullName) Then
-                            Dim asc As Icon = Icon.ExtractAssociatedIcon(targ.TargetPath)
-                            Return asc
-                        Else
-
+                            Return Icon.ExtractAssociatedIcon(targ.TargetPath)
                         End If
-
                     Else
                         If My.Computer.FileSystem.DirectoryExists(f.FullName) Then
-                            Dim asc As Icon = My.Resources.folder_icon
-                            Return asc
-                        Else
-
+                            Return My.Resources.folder_icon
                         End If
                     End If
                 Else
-                    Dim asc As Icon = My.Resources.scut
-                    Return asc
+                    Return My.Resources.scut
                 End If
-            Else
             End If
         Else
-            Dim ic As Icon = iconSource.geticon(path)
-            Return ic
+            Return iconSource.geticon(path)
         End If
         Return My.Resources.scut
     End Function
@@ -58,11 +48,7 @@ Public Class treeview
         If New IO.FileInfo(path).Extension <> ".lnk" Then Return My.Computer.FileSystem.FileExists(path)
         Dim shell As New WshShell
         Dim targ As WshShortcut = shell.CreateShortcut(path)
-        If My.Computer.FileSystem.FileExists(targ.TargetPath) Then
-            Return True
-        Else
-            Return False
-        End If
+        Return My.Computer.FileSystem.FileExists(targ.TargetPath)
     End Function
     'Get path of the shortcuts LNK path; a file that is no shortcut is its own target
     Private Function GetLNKTargetPath(ByVal path As String) As String
@@ -188,7 +174,6 @@ Public Class treeview
                         btn.pinned = True
                         Me.FlowLayoutPanel1.Controls.Add(btn)
                         PinnedProgs.Add(line.Trim)
-                    Else
                     End If
                 End If
             Next
@@ -196,7 +181,6 @@ Public Class treeview
         End If
     End Sub
     Sub GetRatedApps()
-        Dim hasapps As Integer = 0
         Dim xpath As String = My.Application.Info.DirectoryPath & "\appcount.conf"
         If My.Computer.FileSystem.FileExists(xpath) Then
             Dim readstr As String = My.Computer.FileSystem.ReadAllText(xpath)
@@ -208,7 +192,6 @@ Public Class treeview
                     ' after the first.
                     Dim spl As String() = line.Trim.Split(";")
                     apprater.AddScore(spl.GetValue(0), spl.GetValue(1))
-                    hasapps = 1
                 End If
             Next
         End If
@@ -223,11 +206,7 @@ Public Class treeview
                 istrue = True
             End If
         Next
-        If istrue = False Then
-            Return False
-        Else
-            Return True
-        End If
+        Return istrue
     End Function
     Sub AddRatedApps()
         ' The panel is rebuilt from scratch: browser, mail, pins, divider, then rated apps.
@@ -327,7 +306,7 @@ Public Class treeview
     End Sub
 
     Private Sub treeview_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        If Not Form1.Visible = False Then
+        If Form1.Visible Then
             Form1.closemenu = False
         End If
     End Sub
@@ -433,7 +412,6 @@ Public Class treeview
 
     Sub RateApp(ByVal path As String)
 
-        Dim pathretrived As String = GetLNKTargetPath(path)
         ' The default browser and mailer already have fixed buttons, so they are never scored.
         If GetLNKTargetPath(path) <> GetDefaultBrowserPath() And GetLNKTargetPath(path) <> GetDefaultMailerPath() Then
             Dim iscreated As Integer = apprater.IncreaseScore(path)
@@ -456,9 +434,7 @@ Public Class treeview
     Private Sub TreeView1_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseClick
 
 
-        Dim clickednode As New TreeNode
-        clickednode = New TreeNode
-        clickednode = TreeView1.GetNodeAt(e.Location)
+        Dim clickednode As TreeNode = TreeView1.GetNodeAt(e.Location)
 
 
         TreeView1.SelectedNode = clickednode
