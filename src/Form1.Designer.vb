@@ -31,8 +31,8 @@ Partial Class Form1
         Me.recent_items = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.shutdownpanel = New System.Windows.Forms.FlowLayoutPanel
         Me.sh_menu = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.LoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.GoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.LogOffToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.LockToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator
         Me.HibernateToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator
@@ -94,21 +94,21 @@ Partial Class Form1
         '
         'sh_menu
         '
-        Me.sh_menu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.LoToolStripMenuItem, Me.GoToolStripMenuItem, Me.ToolStripMenuItem1, Me.HibernateToolStripMenuItem, Me.ToolStripMenuItem2, Me.RebootToolStripMenuItem, Me.ShutdownToolStripMenuItem})
+        Me.sh_menu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.LogOffToolStripMenuItem, Me.LockToolStripMenuItem, Me.ToolStripMenuItem1, Me.HibernateToolStripMenuItem, Me.ToolStripMenuItem2, Me.RebootToolStripMenuItem, Me.ShutdownToolStripMenuItem})
         Me.sh_menu.Name = "sh_menu"
         Me.sh_menu.Size = New System.Drawing.Size(129, 126)
         '
-        'LoToolStripMenuItem
+        'LogOffToolStripMenuItem
         '
-        Me.LoToolStripMenuItem.Name = "LoToolStripMenuItem"
-        Me.LoToolStripMenuItem.Size = New System.Drawing.Size(128, 22)
-        Me.LoToolStripMenuItem.Text = "Log off"
+        Me.LogOffToolStripMenuItem.Name = "LogOffToolStripMenuItem"
+        Me.LogOffToolStripMenuItem.Size = New System.Drawing.Size(128, 22)
+        Me.LogOffToolStripMenuItem.Text = "Log off"
         '
-        'GoToolStripMenuItem
+        'LockToolStripMenuItem
         '
-        Me.GoToolStripMenuItem.Name = "GoToolStripMenuItem"
-        Me.GoToolStripMenuItem.Size = New System.Drawing.Size(128, 22)
-        Me.GoToolStripMenuItem.Text = "Lock"
+        Me.LockToolStripMenuItem.Name = "LockToolStripMenuItem"
+        Me.LockToolStripMenuItem.Size = New System.Drawing.Size(128, 22)
+        Me.LockToolStripMenuItem.Text = "Lock"
         '
         'ToolStripMenuItem1
         '
@@ -176,8 +176,8 @@ Partial Class Form1
     Friend WithEvents recent_items As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents shutdownpanel As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents sh_menu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents LoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LogOffToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LockToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents RebootToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ShutdownToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -90,27 +90,27 @@ Public Class Form1
                     For Each recentfile As String In My.Computer.FileSystem.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.Recent))
 
 
-                        Dim t0 As New FileInfo(recentfile)
+                        Dim recentinfo As New FileInfo(recentfile)
 
-                        Dim t As New ToolStripMenuItem
+                        Dim item As New ToolStripMenuItem
                         ' Replace drops the extension text from the name, so "report.docx.lnk" is
                         ' shown as "report.docx".
-                        t.Text = Replace(t0.Name, t0.Extension, "")
-                        t.Tag = t0.FullName
-                        t.Image = iconextractor.geticon(t0.FullName).ToBitmap
-                        AddHandler t.Click, AddressOf RecentItem_Click
-                        AddHandler t.MouseLeave, AddressOf RecentItem_Mouseleave
-                        recent_items.Items.Add(t)
+                        item.Text = Replace(recentinfo.Name, recentinfo.Extension, "")
+                        item.Tag = recentinfo.FullName
+                        item.Image = iconextractor.geticon(recentinfo.FullName).ToBitmap
+                        AddHandler item.Click, AddressOf RecentItem_Click
+                        AddHandler item.MouseLeave, AddressOf RecentItem_Mouseleave
+                        recent_items.Items.Add(item)
                         n += 1
                     Next
                     ' An empty Recent folder still shows one item. Its Tag is empty and it has no
                     ' Click handler, so clicking it does nothing.
                     If n = 0 Then
-                        Dim m As New ToolStripMenuItem
-                        m.Text = "Empty"
-                        m.Tag = ""
-                        AddHandler m.MouseLeave, AddressOf RecentItem_Mouseleave
-                        recent_items.Items.Add(m)
+                        Dim emptyitem As New ToolStripMenuItem
+                        emptyitem.Text = "Empty"
+                        emptyitem.Tag = ""
+                        AddHandler emptyitem.MouseLeave, AddressOf RecentItem_Mouseleave
+                        recent_items.Items.Add(emptyitem)
                     End If
                     ' The menu opens 10 pixels inside the panel's right edge, level with the
                     ' clicked link.
@@ -481,11 +481,11 @@ Public Class Form1
         Shell("shutdown /s /t 00 /f", AppWinStyle.Hide)
     End Sub
 
-    Private Sub GoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GoToolStripMenuItem.Click
+    Private Sub LockToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LockToolStripMenuItem.Click
         Shell("rundll32.exe user32.dll, LockWorkStation", AppWinStyle.MinimizedFocus)
     End Sub
 
-    Private Sub LoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoToolStripMenuItem.Click
+    Private Sub LogOffToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogOffToolStripMenuItem.Click
         ' /l logs off the current user.
         Shell("shutdown /l /t 00 /f", AppWinStyle.Hide)
     End Sub

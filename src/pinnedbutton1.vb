@@ -97,11 +97,11 @@ Public Class pinnedbutton1
         If hovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/progbackground.png"), 0, 0, Me.Width, Me.Height)
         Dim txt As String
         ' path must name an existing file, since GetVersionInfo throws otherwise.
-        Dim FileInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(path)
+        Dim versioninfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(path)
         Using iconbitmap As Bitmap = ico.ToBitmap
             e.Graphics.DrawImage(iconbitmap, 2, 2, 36, 36)
         End Using
-        txt = FileInfo.FileDescription
+        txt = versioninfo.FileDescription
         If txt = Nothing Then
             Dim info As New System.IO.FileInfo(path)
             ' With no file description, the file name without its extension is shown, for example

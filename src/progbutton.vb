@@ -28,7 +28,7 @@ Public Class progbutton
     Private Sub progbutton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         If hovered Then e.Graphics.DrawImage(Image.FromFile(Form1.skinpath & "/progbackground.png"), 0, 0, Me.Width, Me.Height)
         Dim txt As String
-        Dim FileInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(path)
+        Dim versioninfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(path)
         Dim f As New Font(Me.Font.FontFamily, Me.Font.Size, FontStyle.Regular, Me.Font.Unit)
         ' ico must be set before the first paint.
         Using iconbitmap As Bitmap = ico.ToBitmap
@@ -36,7 +36,7 @@ Public Class progbutton
         End Using
         ' Me.txt is the field. The local txt holds only the file description.
         e.Graphics.DrawString(Me.txt, Me.Font, Brushes.Black, 42, 3)
-        txt = FileInfo.FileDescription
+        txt = versioninfo.FileDescription
         ' A regular-weight copy of the bold control font, drawn at y 18, below the name.
         e.Graphics.DrawString(txt, f, Brushes.Gray, 42, 18)
         f.Dispose()

@@ -91,7 +91,7 @@ Public Class searchform
                         items.Tag = fi.FullName
                         items.Visible = True
 
-                        AddHandler items.MouseHover, AddressOf mh
+                        AddHandler items.MouseHover, AddressOf ItemHover
                         AddHandler items.Click, AddressOf ItemClick
                         SearchResultsLayoutpanel.Controls.Add(items)
                     Catch ex As Exception
@@ -110,7 +110,7 @@ Public Class searchform
                         items.Tag = fi.FullName
                         items.Visible = True
 
-                        AddHandler items.MouseHover, AddressOf mh
+                        AddHandler items.MouseHover, AddressOf ItemHover
                         AddHandler items.Click, AddressOf ItemClick
                         SearchResultsLayoutpanel.Controls.Add(items)
                     Catch ex As Exception
@@ -143,7 +143,7 @@ Public Class searchform
                         items.Tag = fi.FullName
                         items.Visible = True
 
-                        AddHandler items.MouseHover, AddressOf mh
+                        AddHandler items.MouseHover, AddressOf ItemHover
                         AddHandler items.Click, AddressOf ItemClick
                         SearchResultsLayoutpanel.Controls.Add(items)
                     Catch ex As Exception
@@ -162,7 +162,7 @@ Public Class searchform
                         items.Tag = fi.FullName
                         items.Visible = True
 
-                        AddHandler items.MouseHover, AddressOf mh
+                        AddHandler items.MouseHover, AddressOf ItemHover
                         AddHandler items.Click, AddressOf ItemClick
                         SearchResultsLayoutpanel.Controls.Add(items)
                     Catch ex As Exception
@@ -188,7 +188,7 @@ Public Class searchform
     ''' <summary>
     ''' Repaints only this region of the form when the pointer rests on a result.
     ''' </summary>
-    Private Sub mh(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ItemHover(ByVal sender As Object, ByVal e As EventArgs)
         Me.Invalidate(New Rectangle(12, 478, 377, 26))
 
     End Sub
@@ -216,7 +216,7 @@ Public Class searchform
                         items.fullpath = fi.FullName
                         items.Visible = True
 
-                        AddHandler items.MouseHover, AddressOf mh
+                        AddHandler items.MouseHover, AddressOf ItemHover
                         AddHandler items.Click, AddressOf ItemClick
 
                         SearchResultsLayoutpanel.Controls.Add(items)
@@ -238,7 +238,7 @@ Public Class searchform
                         MsgBox(items.Tag)
                         items.Visible = True
 
-                        AddHandler items.MouseHover, AddressOf mh
+                        AddHandler items.MouseHover, AddressOf ItemHover
                         AddHandler items.Click, AddressOf ItemClick
 
                         SearchResultsLayoutpanel.Controls.Add(items)

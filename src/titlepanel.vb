@@ -6,18 +6,18 @@ Public Class titlepanel
     Public xloc As Integer
     Public lwidth As Integer
 
-    Private Sub resultpanel_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseHover
+    Private Sub titlepanel_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseHover
         hovered = True
         ' Repaint so the hover background is drawn or removed at once.
         Me.Invalidate()
     End Sub
 
-    Private Sub resultpanel_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
+    Private Sub titlepanel_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
         hovered = False
         Me.Invalidate()
     End Sub
 
-    Private Sub resultpanel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub titlepanel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim lcolor As Color = Color.FromArgb(255, 216, 224, 239)
         Dim tcolor As Color = Color.FromArgb(255, 2, 21, 113)
         ' The image is read from the skin folder on every paint while hovered. Image.FromFile
@@ -33,7 +33,7 @@ Public Class titlepanel
         p.Dispose()
     End Sub
 
-    Private Sub resultpanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub titlepanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Width is taken from the results panel only at load; later resizes are not followed.
         Me.Width = searchform.SearchResultsLayoutpanel.Width - 5
     End Sub

@@ -138,15 +138,15 @@ Public Class treeview
 
 
     Function GetDefaultMailerPath() As String
-        Dim DefaultBrowserPath As String
-        Dim key_b As String = "mailto\shell\open\command"
-        Dim browser_key As RegistryKey
-        browser_key = Registry.ClassesRoot.OpenSubKey(key_b)
-        DefaultBrowserPath = CStr(browser_key.GetValue(Nothing))
-        browser_key.Close()
+        Dim DefaultMailerPath As String
+        Dim key_m As String = "mailto\shell\open\command"
+        Dim mailer_key As RegistryKey
+        mailer_key = Registry.ClassesRoot.OpenSubKey(key_m)
+        DefaultMailerPath = CStr(mailer_key.GetValue(Nothing))
+        mailer_key.Close()
         Dim m As Match
         Dim r As Regex = New Regex("[^""].*\.exe", RegexOptions.IgnoreCase)
-        m = r.Match(DefaultBrowserPath)
+        m = r.Match(DefaultMailerPath)
         Return m.Captures(0).Value
     End Function
 
@@ -181,9 +181,9 @@ Public Class treeview
         End If
     End Sub
     Sub GetRatedApps()
-        Dim xpath As String = My.Application.Info.DirectoryPath & "\appcount.conf"
-        If My.Computer.FileSystem.FileExists(xpath) Then
-            Dim readstr As String = My.Computer.FileSystem.ReadAllText(xpath)
+        Dim countpath As String = My.Application.Info.DirectoryPath & "\appcount.conf"
+        If My.Computer.FileSystem.FileExists(countpath) Then
+            Dim readstr As String = My.Computer.FileSystem.ReadAllText(countpath)
             Dim split As String() = readstr.Split(vbNewLine)
             For Each line As String In split
                 If line.Trim <> Nothing Then
@@ -228,12 +228,12 @@ Public Class treeview
         Dim div As New whitediv
         div.Name = "div"
         FlowLayoutPanel1.Controls.Add(div)
-        Dim inhovek As Integer = 1
+        Dim ratedcount As Integer = 1
         For Each a As HighScores.HighScore In apprater.GetScores()
             If PinnedProgs.Count > 0 Then
                 ' With pins, rated buttons are capped at 7 minus the pin count, e.g. 3 pins leave
                 ' room for 4; without pins there is no cap.
-                If inhovek <= 7 - PinnedProgs.Count Then
+                If ratedcount <= 7 - PinnedProgs.Count Then
                     If IsLNKExist(a.Player.Trim) Then
                         If CompareRatedAppToPinnedApp(a.Player.Trim) = False Then
                             Dim b As New pinnedbutton1
@@ -242,7 +242,7 @@ Public Class treeview
                             b.path = GetLNKTargetPath(a.Player.Trim)
                             b.ico = GetIconForLNK(a.Player.Trim)
                             Me.FlowLayoutPanel1.Controls.Add(b)
-                            inhovek += 1
+                            ratedcount += 1
                         End If
                     End If
                 Else
@@ -315,28 +315,28 @@ Public Class treeview
         Me.Location = New Point(12, Form1.Location.Y + 12)
         For Each filez As String In My.Computer.FileSystem.GetFiles(AllProgPath)
             If Not filez.Contains("desktop.ini") Then
-                Dim etre As TreeNode = New TreeNode
+                Dim node As TreeNode = New TreeNode
                 Try
                     ImageList1.Images.Add(GetIconForLNK(filez))
                 Catch ex As Exception
                     Continue For
                 End Try
-                etre.ImageIndex = ImageList1.Images.Count - 1
-                etre.SelectedImageIndex = ImageList1.Images.Count - 1
+                node.ImageIndex = ImageList1.Images.Count - 1
+                node.SelectedImageIndex = ImageList1.Images.Count - 1
                 ' Replace removes every occurrence of the extension text, and the text still holds
                 ' the full path until the loop below.
-                etre.Text = Replace(filez, My.Computer.FileSystem.GetFileInfo(filez).Extension, "")
-                etre.Tag = filez
-                TreeView1.Nodes.Add(etre)
+                node.Text = Replace(filez, My.Computer.FileSystem.GetFileInfo(filez).Extension, "")
+                node.Tag = filez
+                TreeView1.Nodes.Add(node)
             End If
         Next
         For Each dirz As String In My.Computer.FileSystem.GetDirectories(AllProgPath)
-            Dim etre As TreeNode = New TreeNode
-            etre.ImageIndex = 0
-            etre.Text = dirz
-            etre.Tag = "d"
-            TreeView1.Nodes.Add(etre)
-            etre.Nodes.Add("")
+            Dim node As TreeNode = New TreeNode
+            node.ImageIndex = 0
+            node.Text = dirz
+            node.Tag = "d"
+            TreeView1.Nodes.Add(node)
+            node.Nodes.Add("")
         Next
         For Each tn As TreeNode In TreeView1.Nodes
 
