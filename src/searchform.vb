@@ -293,10 +293,7 @@ Public Class searchform
                 coll.Clear()
                 fcoll.Clear()
                 dcoll.Clear()
-                For Each c As Control In SearchResultsLayoutpanel.Controls.Cast(Of Control).ToArray
-                    c.Dispose()
-                Next
-                SearchResultsLayoutpanel.Controls.Clear()
+                ClearResults()
             End If
             BackgroundWorker1.CancelAsync()
             BackgroundWorker2.CancelAsync()
@@ -319,14 +316,21 @@ Public Class searchform
             Timer1.Start()
             Exit Sub
         End If
-        For Each c As Control In SearchResultsLayoutpanel.Controls.Cast(Of Control).ToArray
-            c.Dispose()
-        Next
-        SearchResultsLayoutpanel.Controls.Clear()
+        ClearResults()
         coll.Clear()
         fcoll.Clear()
         dcoll.Clear()
         BackgroundWorker1.RunWorkerAsync()
+    End Sub
+
+    ''' <summary>
+    ''' Takes the result rows out of the panel and disposes them.
+    ''' </summary>
+    Private Sub ClearResults()
+        For Each c As Control In SearchResultsLayoutpanel.Controls.Cast(Of Control).ToArray
+            c.Dispose()
+        Next
+        SearchResultsLayoutpanel.Controls.Clear()
     End Sub
 
     Private Sub BackgroundWorker2_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
