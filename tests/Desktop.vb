@@ -69,11 +69,12 @@ Public Module Desktop
     End Sub
 
     ''' <summary>
-    ''' Waits for the program's message box and closes it with the pointer on the menu, where the
-    ''' focus goes back then.
+    ''' Waits until the program's message box is the active window, as a user could only click it
+    ''' then, and closes it with the pointer on the menu, where the focus goes back then. Closed
+    ''' sooner, its late activation leaves no window of the program active and closes the menu.
     ''' </summary>
     Public Sub CloseMessage()
-        Ui.WaitFor(Function() Application.OpenForms.OfType(Of Form).Any(Function(f) f.GetType.Name = "MessageBoxForm"), "the message")
+        Ui.WaitFor(Function() Form.ActiveForm IsNot Nothing AndAlso Form.ActiveForm.GetType.Name = "MessageBoxForm", "the message")
         Xdotool("mousemove 200 700")
         Ui.Run(Sub() Application.OpenForms.OfType(Of Form).First(Function(f) f.GetType.Name = "MessageBoxForm").Close())
     End Sub
